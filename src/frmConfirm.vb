@@ -12,7 +12,7 @@ Public Class frmConfirm
 
         ' The port is appended after a comma only when it is non-empty, so "srv" with port "1433"
         ' shows "srv,1433" and an empty port shows just "srv".
-        Me.tbMessage.Text = "[Registry Key]" + vbNewLine + "HKEY_LOCAL_MACHINE\SOFTWARE\sample-vendor.example\" + infoDB.RegKey + vbNewLine + vbNewLine _
+        Me.tbMessage.Text = "[Registry Key]" + vbNewLine + "HKEY_LOCAL_MACHINE\" + DBInfo.PrefixRegKey + infoDB.RegKey + vbNewLine + vbNewLine _
                             + "[SQL Server]" + vbNewLine + CStr(infoDB.Values("DBServer")) + CStr(IIf(CStr(infoDB.Values("DBPort")) = "", "", "," + CStr(infoDB.Values("DBPort")))) + vbNewLine + vbNewLine _
                             + "[DB Name]" + vbNewLine + CStr(infoDB.Values("DBName")) + vbNewLine + vbNewLine _
                             + "[SQL Server User Name]" + vbNewLine + CStr(infoDB.Values("DBUser")) + vbNewLine + vbNewLine _

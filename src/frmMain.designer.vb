@@ -171,7 +171,7 @@ Partial Class frmMain
         Me.lbRegistry.Name = "lbRegistry"
         Me.lbRegistry.Size = New System.Drawing.Size(269, 12)
         Me.lbRegistry.TabIndex = 15
-        Me.lbRegistry.Text = "(HKEY_LOCAL_MACHINE\SOFTWARE\vendor.example)"
+        Me.lbRegistry.Text = "(HKEY_LOCAL_MACHINE\" + DBInfo.PrefixRegKey.TrimEnd("\"c) + ")"
         '
         'frmMain
         '
