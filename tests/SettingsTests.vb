@@ -50,8 +50,8 @@ Public Class SettingsTests
                 End Function)
             Assert.Equal(Written, MessageOf(boxes.Single()))
             Assert.Equal("(" & shown.Substring(0, shown.Length - TestKey.Length - 1) & ")", main.lbRegistry.Text)
-            Dim saved As RegistryKey = Registry.LocalMachine.OpenSubKey(shown.Substring("HKEY_LOCAL_MACHINE\".Length))
-            Assert.Equal({"127.0.0.1", "1433", "salesdb", "appuser"}, {"DBServer", "DBPort", "DBName", "DBUser"}.Select(Function(name) CStr(saved.GetValue(name))))
+            Dim path As String = shown.Substring("HKEY_LOCAL_MACHINE\".Length)
+            Assert.Equal({"127.0.0.1", "1433", "salesdb", "appuser"}, {"DBServer", "DBPort", "DBName", "DBUser"}.Select(Function(name) DBInfo.getRegValue(path, name)))
             Assert.Equal("pa55word", StoredPassword())
             Assert.Equal("", DBInfo.getRegValue(KeyPath, "DBMissing"))
         End Using
