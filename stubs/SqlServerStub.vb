@@ -100,11 +100,12 @@ Public Module SqlServerStub
     ' Checks the user, password and database of a LOGIN7 message and answers with LOGINACK or with SQL Server's error.
     Private Function LoginAnswer(ByVal login As Byte(), ByVal database As String, ByVal user As String, ByVal password As String) As Byte()
         Dim loginUser As String = LoginString(login, 40, False)
+        Dim loginDatabase As String = LoginString(login, 68, False)
         Dim answer As New BinaryWriter(New MemoryStream(), Encoding.Unicode)
         If loginUser <> user OrElse LoginString(login, 44, True) <> password Then
             WriteError(answer, 18456, 14, "Login failed for user '" & loginUser & "'.")
-        ElseIf LoginString(login, 68, False) <> database Then
-            WriteError(answer, 4060, 11, "Cannot open database """ & LoginString(login, 68, False) & """ requested by the login. The login failed.")
+        ElseIf loginDatabase <> database Then
+            WriteError(answer, 4060, 11, "Cannot open database """ & loginDatabase & """ requested by the login. The login failed.")
         Else
             Dim ack As BinaryWriter = Token(answer, &HAD)
             ack.Write(CByte(1))
