@@ -12,6 +12,15 @@ Public Class frmTest
         Me.tbMessage.Text &= mText
     End Sub
 
+    ' Once the form is closed its window handle is gone and Invoke throws on this worker thread,
+    ' which would end the program: the text then has no one to show it to and is dropped.
+    Private Sub InvokeSetText(ByVal d As SetTextCallback, ByVal mText As String)
+        Try
+            Me.Invoke(d, mText)
+        Catch ex As InvalidOperationException
+        End Try
+    End Sub
+
     Private Sub CheckConnection()
         ' Forms controls are not thread safe. So, don’t access others thread directly. Invoke method please.
         Dim d As New SetTextCallback(AddressOf SetText)
@@ -19,12 +28,12 @@ Public Class frmTest
             Using db As New SqlConnection(tbConnectionString.Text.Trim)
                 Try
                     Cursor.Current = Cursors.WaitCursor
-                    Me.Invoke(d, "接続中 ..." & Environment.NewLine)
+                    InvokeSetText(d, "接続中 ..." & Environment.NewLine)
                     db.Open()
-                    Me.Invoke(d, "接続成功" & Environment.NewLine)
+                    InvokeSetText(d, "接続成功" & Environment.NewLine)
 
                 Catch ex As Exception
-                    Me.Invoke(d, "接続失敗" & Environment.NewLine & Environment.NewLine & "[エラーメッセージ]" & Environment.NewLine & ex.Message)
+                    InvokeSetText(d, "接続失敗" & Environment.NewLine & Environment.NewLine & "[エラーメッセージ]" & Environment.NewLine & ex.Message)
                 Finally
                     db.Close()
                     Cursor.Current = Cursors.Default

@@ -1,5 +1,6 @@
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Threading
 Imports Xunit
 
@@ -55,5 +56,36 @@ Public Class ConnectionTests
     <Fact>
     Public Sub BlankPort_LeavesTheCommaOutOfTheDataSource()
         Assert.StartsWith("Data Source=127.0.0.1;Initial Catalog=salesdb;", RunConnectionTest("", "pa55word").tbConnectionString.Text)
+    End Sub
+
+    ' The test host lets a worker thread's exception pass unseen, where the program ends on it, so the
+    ' window's own CheckConnection runs once more here on a thread that keeps what it throws.
+    <Fact>
+    Public Sub ClosingTheWindowWhileConnecting_ThrowsNothingOnTheWorkerThread()
+        Dim silent As New TcpListener(IPAddress.Loopback, 0) ' takes connections and never answers
+        silent.Start()
+        Dim connecting As String = "接続中 ..." & Environment.NewLine
+        Dim worker As Thread = Nothing
+        Dim thrown As Exception = Nothing
+        Using main As frmMain = Filled(CStr(CType(silent.LocalEndpoint, IPEndPoint).Port), "pa55word")
+            ClickAndAnswer(main.btConnectionTest,
+                Function(shown)
+                    If worker Is Nothing Then
+                        worker = New Thread(
+                            Sub()
+                                Try
+                                    GetType(frmTest).GetMethod("CheckConnection", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(shown, Nothing)
+                                Catch ex As TargetInvocationException
+                                    thrown = ex.InnerException
+                                End Try
+                            End Sub)
+                        worker.Start()
+                    End If
+                    Return If(DirectCast(shown, frmTest).tbMessage.Text = connecting & connecting, DialogResult.Cancel, DialogResult.None)
+                End Function)
+        End Using
+        Assert.True(worker.Join(30000))
+        silent.Stop()
+        Assert.Null(thrown)
     End Sub
 End Class
