@@ -21,7 +21,7 @@ Public Class Crypt
         Dim encryptor As ICryptoTransform = des.CreateEncryptor()
 
         ' byte型配列に変換    
-        Dim inBuf As Byte() = ASCIIEncoding.ASCII.GetBytes(sIn)
+        Dim inBuf As Byte() = UTF8Encoding.UTF8.GetBytes(sIn)
 
         ' 暗号化した値を取得する 
         Dim outBuf As Byte() = encryptor.TransformFinalBlock(inBuf, 0, inBuf.Length)
@@ -53,7 +53,7 @@ Public Class Crypt
         Dim outBuf As Byte() = decryptor.TransformFinalBlock(inBuf, 0, inBuf.Length)
 
         ' 復号した文字列を返す         
-        Return ASCIIEncoding.ASCII.GetString(outBuf)
+        Return UTF8Encoding.UTF8.GetString(outBuf)
     End Function
 
     Public Shared Function CreateKey(ByVal bytes As Integer) As String
