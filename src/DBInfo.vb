@@ -43,6 +43,7 @@ Public Class DBInfo
             reg = Registry.LocalMachine.CreateSubKey(RegKeyPath)
         End If
         reg.SetValue(SubKey, Value)
+        reg.Close()
     End Sub
 
     Private Function existRegKey(ByVal RegKeyPath As String) As Boolean
@@ -50,6 +51,7 @@ Public Class DBInfo
         If reg Is Nothing Then
             Return False
         Else
+            reg.Close()
             Return True
         End If
     End Function
