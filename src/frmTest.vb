@@ -12,11 +12,13 @@ Public Class frmTest
         Me.tbMessage.Text &= mText
     End Sub
 
+    ' Invokes on tbMessage, whose InvokeRequired the worker checked: Load runs before the form's own
+    ' handle is complete, so under Mono Me.Invoke could run SetText on the worker itself.
     ' Once the form is closed its window handle is gone and Invoke throws on this worker thread,
     ' which would end the program: the text then has no one to show it to and is dropped.
     Private Sub InvokeSetText(ByVal d As SetTextCallback, ByVal mText As String)
         Try
-            Me.Invoke(d, mText)
+            tbMessage.Invoke(d, mText)
         Catch ex As InvalidOperationException
         End Try
     End Sub
